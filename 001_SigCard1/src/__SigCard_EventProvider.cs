@@ -1,0 +1,87 @@
+namespace SigCard1 {
+    using System;
+    using System.Collections;
+    using System.Runtime.InteropServices;
+    
+    
+    // CLASS:    __SigCard_EventProvider
+    // 
+    // Provides the implementation of a strongly typed event
+    // providing class for the source interface that defines the events.
+    // 
+    internal sealed partial class __SigCard_EventProvider : __SigCard_Event, IDisposable {
+        private UCOMIConnectionPointContainer m_ConnectionPointContainer;
+
+        private ArrayList m_aEventSinkHelpers;
+
+        private UCOMIConnectionPoint m_ConnectionPoint;
+
+        private void Init() {
+            UCOMIConnectionPoint tmpConnectionPoint = null;
+            // IID of the __SigCard source interface, passed to FindConnectionPoint to locate its
+            // connection point.
+            Guid tmpIID = new Guid(new byte[] { 117, 38, 152, 94, 78, 28, 102, 69, 154, 14, 237, 39, 73, 243, 127, 212 });
+            m_ConnectionPointContainer.FindConnectionPoint(ref tmpIID, out tmpConnectionPoint);
+            m_ConnectionPoint = tmpConnectionPoint;
+            m_aEventSinkHelpers = new ArrayList();
+        }
+        
+        /// <summary>
+        /// Each handler gets its own sink and its own Advise, so adding the same handler twice
+        /// yields two callbacks per card.
+        /// </summary>
+        public void add_CardReceived(__SigCard_CardReceivedEventHandler handler) {
+            lock (this) {
+                // The connection point is looked up lazily on first subscription, and again after
+                // the last sink was removed.
+                if ((m_ConnectionPoint == null)) {
+                    Init();
+                }
+                __SigCard_SinkHelper eventSink = new __SigCard_SinkHelper();
+                int cookie = 0;
+                m_ConnectionPoint.Advise(eventSink, out cookie);
+                eventSink.m_dwCookie = cookie;
+                // The delegate is set after Advise, so a card arriving in between finds a null
+                // delegate and is ignored.
+                eventSink.m_CardReceivedDelegate = handler;
+                m_aEventSinkHelpers.Add(eventSink);
+            }
+        }
+        
+        public void remove_CardReceived(__SigCard_CardReceivedEventHandler handler) {
+            lock (this) {
+                int eventSinkCount = m_aEventSinkHelpers.Count;
+                for (int eventSinkIndex = 0; (eventSinkIndex < eventSinkCount); eventSinkIndex = (eventSinkIndex + 1)) {
+                    __SigCard_SinkHelper eventSink = ((__SigCard_SinkHelper)(m_aEventSinkHelpers[eventSinkIndex]));
+                    // Only the first sink whose delegate equals the handler is removed; removing
+                    // an unknown handler does nothing.
+                    if (((eventSink.m_CardReceivedDelegate != null) 
+                                && eventSink.m_CardReceivedDelegate.Equals(handler))) {
+                        m_aEventSinkHelpers.RemoveAt(eventSinkIndex);
+                        m_ConnectionPoint.Unadvise(eventSink.m_dwCookie);
+                        // eventSinkCount was taken before RemoveAt, so 1 means the list is now
+                        // empty and the connection point is released.
+                        if ((eventSinkCount == 1)) {
+                            Marshal.ReleaseComObject(m_ConnectionPoint);
+                            m_ConnectionPoint = null;
+                            m_aEventSinkHelpers = null;
+                        }
+                        break;
+                    }
+                }
+            }
+        }
+        
+        public __SigCard_EventProvider(object ConnectionPointContainer) {
+            m_ConnectionPointContainer = ((UCOMIConnectionPointContainer)(ConnectionPointContainer));
+        }
+        
+        public void Dispose() {
+            {
+                // Dispose relies on Finalize to detach any sinks still advised.
+                Finalize();
+                GC.SuppressFinalize(this);
+            }
+        }
+    }
+}
