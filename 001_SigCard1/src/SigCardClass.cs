@@ -15,6 +15,17 @@ namespace SigCard1 {
     public class SigCardClass : _SigCard, SigCard, __SigCard_Event {
         
         [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void _VtblGap7_482();
+        
+        [DispId(1745027072)]
+        public virtual extern short MSRType {
+            [MethodImpl(MethodImplOptions.InternalCall)]
+            get;
+            [MethodImpl(MethodImplOptions.InternalCall)]
+            set;
+        }
+        
+        [MethodImpl(MethodImplOptions.InternalCall)]
         [DispId(0x60030002)]
         [return: MarshalAs(UnmanagedType.Struct)]
         public virtual extern object GetCardState();
@@ -36,5 +47,7 @@ namespace SigCard1 {
         [MethodImpl(MethodImplOptions.InternalCall)]
         [DispId(0x60030008)]
         public virtual extern short SetCardState([In] [Out] ref short state);
+        
+        public virtual extern event __SigCard_CardReceivedEventHandler CardReceived;
     }
 }

@@ -10,11 +10,19 @@
     public interface _SigCard
     {
         /// <summary>
-        /// Reserves vtable slots before GetCardState so the interface's slots line up with the COM
-        /// layout; removing or reordering entries shifts every later call.
+        /// Reserves vtable slots before MSRType and GetCardState so the interface's slots line up
+        /// with the COM layout; removing or reordering entries shifts every later call.
         /// </summary>
         [SpecialName]
         void _VtblGap7_482();
+
+        [DispId(1745027072)]
+        short MSRType {
+            [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
+            get;
+            [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
+            set;
+        }
         #region Methods
 
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]

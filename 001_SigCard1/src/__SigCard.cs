@@ -10,7 +10,6 @@ namespace SigCard1
     /// nothing.
     /// </summary>
     [ComVisible(false)]
-    [TypeLibType((short)0x10)]
     public delegate void __SigCard_CardReceivedEventHandler();
     
     [ComImport]

@@ -72,6 +72,11 @@ namespace SigCard1 {
             }
         }
         
+        event __SigCard_CardReceivedEventHandler __SigCard_Event.CardReceived {
+            add { add_CardReceived(value); }
+            remove { remove_CardReceived(value); }
+        }
+        
         public __SigCard_EventProvider(object ConnectionPointContainer) {
             m_ConnectionPointContainer = ((UCOMIConnectionPointContainer)(ConnectionPointContainer));
         }
@@ -81,6 +86,22 @@ namespace SigCard1 {
                 // Dispose relies on Finalize to detach any sinks still advised.
                 Finalize();
                 GC.SuppressFinalize(this);
+            }
+        }
+        
+        /// <summary>
+        /// Detaches every sink still advised and releases the connection point.
+        /// </summary>
+        public void Finalize() {
+            lock (this) {
+                if ((m_ConnectionPoint != null)) {
+                    foreach (__SigCard_SinkHelper eventSink in m_aEventSinkHelpers) {
+                        m_ConnectionPoint.Unadvise(eventSink.m_dwCookie);
+                    }
+                    Marshal.ReleaseComObject(m_ConnectionPoint);
+                    m_ConnectionPoint = null;
+                    m_aEventSinkHelpers = null;
+                }
             }
         }
     }

@@ -136,6 +136,23 @@ namespace AxSigCard1{
         }
         
         /// <summary>
+        /// Where the base cannot host ActiveX (Mono off Windows), the control is created from its
+        /// ProgId and its CardReceived is joined to the multicaster, with no window of its own.
+        /// </summary>
+        protected override void CreateHandle() {
+            try {
+                base.CreateHandle();
+            }
+            catch (System.NotSupportedException) {
+                if ((this.ocx == null)) {
+                    this.ocx = ((SigCard1._SigCard)(Microsoft.VisualBasic.Interaction.CreateObject("SigCard1.SigCard", "")));
+                    this.eventMulticaster = new AxSigCardEventMulticaster(this);
+                    ((SigCard1.__SigCard_Event)(this.ocx)).CardReceived += new SigCard1.__SigCard_CardReceivedEventHandler(this.eventMulticaster.CardReceived);
+                }
+            }
+        }
+        
+        /// <summary>
         /// Reads the handler field once per check and once per call; a handler removed between the
         /// two on another thread can still be invoked or leave null.
         /// </summary>
