@@ -13,8 +13,6 @@ namespace SigCardStub {
 
         private short comPort = 1;
 
-        private short cardState;
-
         private FileStream reader;
 
         private Thread readerThread;
@@ -37,7 +35,7 @@ namespace SigCardStub {
         }
 
         public object GetCardState() {
-            return cardState;
+            return (short)(reader == null ? 0 : 1);
         }
 
         public short SetCardState(ref short state) {
@@ -47,7 +45,6 @@ namespace SigCardStub {
                 readerThread.Abort();
                 reader = null;
             }
-            cardState = 0;
             if (state != 1) {
                 return 0;
             }
@@ -58,7 +55,6 @@ namespace SigCardStub {
             catch (Exception) {
                 return 1;
             }
-            cardState = 1;
             FileStream stream = reader;
             SynchronizationContext context = SynchronizationContext.Current ?? new SynchronizationContext();
             readerThread = new Thread(() => Read(stream, context)) { IsBackground = true };
