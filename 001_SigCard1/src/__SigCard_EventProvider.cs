@@ -50,7 +50,7 @@ namespace SigCard1 {
         
         public void remove_CardReceived(__SigCard_CardReceivedEventHandler handler) {
             lock (this) {
-                int eventSinkCount = m_aEventSinkHelpers.Count;
+                int eventSinkCount = ((m_aEventSinkHelpers == null) ? 0 : m_aEventSinkHelpers.Count);
                 for (int eventSinkIndex = 0; (eventSinkIndex < eventSinkCount); eventSinkIndex = (eventSinkIndex + 1)) {
                     __SigCard_SinkHelper eventSink = ((__SigCard_SinkHelper)(m_aEventSinkHelpers[eventSinkIndex]));
                     // Only the first sink whose delegate equals the handler is removed; removing

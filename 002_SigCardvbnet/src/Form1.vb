@@ -55,9 +55,9 @@ Public Class Form1
         ' A swipe is complete only when the text ends with "?" then CR (Asc 13). Mid is 1-based,
         ' so Len-1 is the second-to-last character. Empty text throws and goes to L0.
         If (Asc(s.Substring(Len(TextBox1.Text) - 1, 1)) = 13 _
-            And Mid(TextBox1.Text, Len(TextBox1.Text) - 1, 1) = "?") Then
+            AndAlso Mid(TextBox1.Text, Len(TextBox1.Text) - 1, 1) = "?") Then
             Timer1.Enabled = False
-            If (s.Substring(0, 11) = "21088811D02") Then
+            If (Mid(s, 1, 11) = "21088811D02") Then
                 ' Skips the 11-character prefix plus the one character after it, so the kept data
                 ' starts at index 12.
                 TextBox1.Text = s.Substring(12, Len(TextBox1.Text) - 12)

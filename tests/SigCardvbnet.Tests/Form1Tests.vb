@@ -52,6 +52,13 @@ Public Class Form1Tests
             Reader.Until(Function() Control(form, "TextBox2").Text = Swipe)
             reader.Swipe(Swipe.Replace("DOE/JOHN", "ROE/JANE"))
             Reader.Until(Function() Control(form, "TextBox2").Text = Swipe.Replace("DOE/JOHN", "ROE/JANE"))
+            ' A short swipe whose first piece waits in the buffer over a timer tick.
+            reader.Swipe("%")
+            Reader.Until(Function() Control(form, "TextBox1").Text = "%")
+            Dim tickDone As Date = Date.Now.AddMilliseconds(700)
+            Reader.Until(Function() Date.Now > tickDone)
+            reader.Swipe("E?" & vbCr)
+            Reader.Until(Function() Control(form, "TextBox2").Text = "%E?" & vbCr)
             Control(form, "Closebtn").PerformClick()
         End Using
     End Sub
