@@ -7,8 +7,8 @@ namespace SigCard1 {
     /// <summary>
     /// COM coclass; its methods dispatch through the listed DispIds to the registered component.
     /// </summary>
-    [TypeLibType(((short)32))]
-    [ClassInterface(((short)0))]
+    [TypeLibType(TypeLibTypeFlags.FControl)]
+    [ClassInterface(ClassInterfaceType.None)]
     [Guid("E3E7DA30-203B-4FFC-A3E1-7E61748A5B90")]
     [ComSourceInterfaces("SigCard1.__SigCard\0\0")]
     [ComImport()]

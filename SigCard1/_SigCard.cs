@@ -6,7 +6,7 @@
 
     [ComImport]
     [Guid("065C1940-2D4A-4B06-8CB6-EFF689A7D035")]
-    [TypeLibType(4304)]
+    [TypeLibType(TypeLibTypeFlags.FHidden | TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
     public interface _SigCard
     {
         /// <summary>

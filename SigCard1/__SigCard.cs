@@ -13,9 +13,9 @@ namespace SigCard1
     public delegate void __SigCard_CardReceivedEventHandler();
     
     [ComImport]
-    [InterfaceType((short)2)]
+    [InterfaceType(ComInterfaceType.InterfaceIsIDispatch)]
     [Guid("5E982675-1C4E-4566-9A0E-ED2749F37FD4")]
-    [TypeLibType((short)0x1090)]
+    [TypeLibType(TypeLibTypeFlags.FHidden | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
     public interface __SigCard
     {
         #region Methods

@@ -6,7 +6,7 @@ namespace SigCard1 {
     /// .NET event interface of the __SigCard source interface, served by __SigCard_EventProvider.
     /// </summary>
     [ComEventInterface(typeof(__SigCard), typeof(__SigCard_EventProvider))]
-    [TypeLibType(((short)16))]
+    [TypeLibType(TypeLibTypeFlags.FHidden)]
     [ComVisible(false)]
     public interface __SigCard_Event {
         
