@@ -176,8 +176,7 @@ namespace AxSigCard1{
         /// sender is the hosting AxSigCard rather than this sink, so handlers see the form control.
         /// </summary>
         public virtual void CardReceived() {
-            System.EventArgs e = new System.EventArgs();
-            this.parent.RaiseOnCardReceived(parent, e);
+            this.parent.RaiseOnCardReceived(this.parent, new System.EventArgs());
         }
     }
 }

@@ -17,12 +17,10 @@ namespace SigCard1 {
         private UCOMIConnectionPoint m_ConnectionPoint;
 
         private void Init() {
-            UCOMIConnectionPoint tmpConnectionPoint = null;
             // IID of the __SigCard source interface, passed to FindConnectionPoint to locate its
             // connection point.
-            Guid tmpIID = new Guid(new byte[] { 117, 38, 152, 94, 78, 28, 102, 69, 154, 14, 237, 39, 73, 243, 127, 212 });
-            m_ConnectionPointContainer.FindConnectionPoint(ref tmpIID, out tmpConnectionPoint);
-            m_ConnectionPoint = tmpConnectionPoint;
+            Guid iid = typeof(__SigCard).GUID;
+            m_ConnectionPointContainer.FindConnectionPoint(ref iid, out m_ConnectionPoint);
             m_aEventSinkHelpers = new ArrayList();
         }
         
@@ -38,9 +36,7 @@ namespace SigCard1 {
                     Init();
                 }
                 __SigCard_SinkHelper eventSink = new __SigCard_SinkHelper();
-                int cookie = 0;
-                m_ConnectionPoint.Advise(eventSink, out cookie);
-                eventSink.m_dwCookie = cookie;
+                m_ConnectionPoint.Advise(eventSink, out eventSink.m_dwCookie);
                 // The delegate is set after Advise, so a card arriving in between finds a null
                 // delegate and is ignored.
                 eventSink.m_CardReceivedDelegate = handler;
@@ -82,11 +78,9 @@ namespace SigCard1 {
         }
         
         public void Dispose() {
-            {
-                // Dispose relies on Finalize to detach any sinks still advised.
-                Finalize();
-                GC.SuppressFinalize(this);
-            }
+            // Dispose relies on Finalize to detach any sinks still advised.
+            Finalize();
+            GC.SuppressFinalize(this);
         }
         
         /// <summary>
