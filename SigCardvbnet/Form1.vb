@@ -42,25 +42,25 @@ Public Class Form1
         End If
     End Sub
 
-    Private Sub ComboBox1_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
+    Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
         On Error Resume Next
         AxSigCard1.SetComPort(ComboBox1.Text)
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
-        On Error GoTo L0
+        On Error GoTo ErrorHandler
 
         Dim s As String
         s = TextBox1.Text
         ' A swipe is complete only when the text ends with "?" then CR (Asc 13). Mid is 1-based,
-        ' so Len-1 is the second-to-last character. Empty text throws and goes to L0.
-        If (Asc(s.Substring(Len(TextBox1.Text) - 1, 1)) = 13 _
-            AndAlso Mid(TextBox1.Text, Len(TextBox1.Text) - 1, 1) = "?") Then
+        ' so Len-1 is the second-to-last character. Empty text throws and goes to ErrorHandler.
+        If (Asc(s.Substring(Len(s) - 1, 1)) = 13 _
+            AndAlso Mid(s, Len(s) - 1, 1) = "?") Then
             Timer1.Enabled = False
             If (Mid(s, 1, 11) = "21088811D02") Then
                 ' Skips the 11-character prefix plus the one character after it, so the kept data
                 ' starts at index 12.
-                TextBox1.Text = s.Substring(12, Len(TextBox1.Text) - 12)
+                TextBox1.Text = s.Substring(12, Len(s) - 12)
             End If
             TextBox2.Text = TextBox1.Text
             TextBox1.Text = ""
@@ -68,7 +68,7 @@ Public Class Form1
         End If
         Exit Sub
 
-L0:
+ErrorHandler:
         ' The error may come after the timer was stopped, so restart it. The buffered text is
         ' dropped.
         TextBox1.Text = ""
